@@ -103,6 +103,10 @@ Friend Class Form1
 
         ' Grundfaktor
         Faktor = Erdumfang / 256 / 524288
+        ' DownloadOneTile renames .jpeg tiles to .jpg when it writes world files, so a tile already
+        ' on disk is looked for under that name.
+        Dim TileExt As String = FileExt
+        If FileExt = ".jpeg" And CheckSaveJpegAsJpg.Checked And CheckCreateWorldFiles.Checked Then TileExt = ".jpg"
 
         For Ebene = LevelMin To LevelMax
 
@@ -153,7 +157,7 @@ Friend Class Form1
                     ' The URL and the local path share the level/row/column layout. UrlBase must
                     ' end with a separator, because nothing is inserted before the level.
                     URLString = UrlBase + Ebene.ToString + "/" + Zeilenzaehler.ToString + "/" + Spaltenzaehler.ToString + FileExt
-                    If Not System.IO.File.Exists(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt) Then
+                    If Not System.IO.File.Exists(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + TileExt) Then
                         ' wenn es die Datei noch nicht gibt
                         DownloadOneTile(URLString, Ebene, Zeilenzaehler, Spaltenzaehler, Log)
 
@@ -162,7 +166,7 @@ Friend Class Form1
                         If CheckRebuildTileCache.Checked Then
                             ' wenn die Datei schon da war und trotzdem herunterkopiert werden soll
                             ' zunächst die alte löschen
-                            System.IO.File.Delete(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt)
+                            System.IO.File.Delete(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + TileExt)
                             DownloadOneTile(URLString, Ebene, Zeilenzaehler, Spaltenzaehler, Log)
 
                         Else

@@ -106,6 +106,7 @@ Public Class DownloadTests
         Dim world As String() = File.ReadAllLines(Path.Combine(folder, "out", "10", "359", "540.jgw"))
         Assert.Equal(Pixel10 / 2, Double.Parse(world(0), Globalization.CultureInfo.InvariantCulture), 6)
         Assert.Equal(-Pixel10 / 2, Double.Parse(world(3), Globalization.CultureInfo.InvariantCulture), 6)
+        Assert.EndsWith("; schon vorhanden", Download(folder, HiDpiSource, "10-10", Point, "011").Single())
     End Sub
 
     <Fact>
