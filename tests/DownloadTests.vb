@@ -83,7 +83,11 @@ Public Class DownloadTests
         Assert.Equal(expected.Count, log.Count(Function(line) line.EndsWith("; heruntergeladen")))
         Dim world As Double() = File.ReadAllLines(Path.Combine(folder, "out", "10", "357", "539.pgw")).Select(Function(line) Double.Parse(line, Globalization.CultureInfo.InvariantCulture)).ToArray()
         Dim half As Double = Math.PI * 6378137
-        Assert.Equal({Pixel10, 0, 0, -Pixel10, 539 * 256 * Pixel10 - half, -357 * 256 * Pixel10 + half}, world, New DoubleComparer())
+        Dim expectedWorld As Double() = {Pixel10, 0, 0, -Pixel10, 539 * 256 * Pixel10 - half, -357 * 256 * Pixel10 + half}
+        Assert.Equal(6, world.Length)
+        For i As Integer = 0 To 5
+            Assert.Equal(expectedWorld(i), world(i), 6)
+        Next
     End Sub
 
     <Fact>
@@ -132,14 +136,4 @@ Public Class DownloadTests
     Private Shared Sub Click(ByVal target As Button)
         GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
     End Sub
-
-    Private Class DoubleComparer
-        Implements IEqualityComparer(Of Double)
-        Public Overloads Function Equals(ByVal x As Double, ByVal y As Double) As Boolean Implements IEqualityComparer(Of Double).Equals
-            Return Math.Abs(x - y) < 0.000001
-        End Function
-        Public Overloads Function GetHashCode(ByVal value As Double) As Integer Implements IEqualityComparer(Of Double).GetHashCode
-            Return 0
-        End Function
-    End Class
 End Class
