@@ -63,6 +63,13 @@ Friend Class Form1
             Exit Sub
         End If
 
+        Dim XMin As Integer = CInt(TbWest.Text)
+        Dim XMax As Integer = CInt(TbOst.Text)
+        Dim YMin As Integer = CInt(TbSued.Text)
+        Dim YMax As Integer = CInt(TbNord.Text)
+        Dim LevelMin As Integer = CInt(TbMinLevel.Text)
+        Dim LevelMax As Integer = CInt(TbMaxLevel.Text)
+
         If CheckLog.Checked Or Log Then
             ' Log file number 2 stays open for the whole run, and Output mode overwrites an
             ' existing log.
@@ -83,12 +90,6 @@ Friend Class Form1
         ' This is about 40075016.69 m. The tile grid spans x and y from -Erdumfang/2 to
         ' +Erdumfang/2, that is ±20037508.34 m.
         Erdumfang = 2 * Erdradius * System.Math.PI
-        Dim XMin As Integer = CInt(TbWest.Text)
-        Dim XMax As Integer = CInt(TbOst.Text)
-        Dim YMin As Integer = CInt(TbSued.Text)
-        Dim YMax As Integer = CInt(TbNord.Text)
-        Dim LevelMin As Integer = CInt(TbMinLevel.Text)
-        Dim LevelMax As Integer = CInt(TbMaxLevel.Text)
         Zielverzeichnis = TbDestFolder.Text
 
         ' Korrektur Backslashes
@@ -103,10 +104,10 @@ Friend Class Form1
 
         ' Grundfaktor
         Faktor = Erdumfang / 256 / 524288
-        ' DownloadOneTile renames .jpeg tiles to .jpg when it writes world files, so a tile already
-        ' on disk is looked for under that name.
+        ' DownloadOneTile renames .jpeg tiles to .jpg when asked, so a tile already on disk is
+        ' looked for under that name.
         Dim TileExt As String = FileExt
-        If FileExt = ".jpeg" And CheckSaveJpegAsJpg.Checked And CheckCreateWorldFiles.Checked Then TileExt = ".jpg"
+        If FileExt = ".jpeg" And CheckSaveJpegAsJpg.Checked Then TileExt = ".jpg"
 
         For Ebene = LevelMin To LevelMax
 
@@ -263,14 +264,15 @@ Friend Class Form1
 
             Labeltext = "Kachel " + Counter.ToString + " (" + Convert.ToInt64((Spaltenzaehler * 256 * tilesize_in_m) - Erdumfang / 2).ToString + "/" + Convert.ToInt64((-Zeilenzaehler * 256 * tilesize_in_m) + Erdumfang / 2).ToString + ") ..." + Microsoft.VisualBasic.Right(UrlString, 40) + " heruntergeladen"
 
+            If FileExt = ".jpeg" And CheckSaveJpegAsJpg.Checked Then
+                Rename(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jpeg", Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jpg")
+            End If
+
             ' Worldfiles erzeugen
             If CheckCreateWorldFiles.Checked Then
                 ' The .jgw name is used even when the image is renamed to .jpg. Every other
                 ' extension gets .pgw.
                 If FileExt = ".jpeg" Then
-                    If CheckSaveJpegAsJpg.Checked Then
-                        Rename(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jpeg", Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jpg")
-                    End If
                     FileOpen(1, Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jgw", OpenMode.Output)
                 Else
                     FileOpen(1, Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".pgw", OpenMode.Output)

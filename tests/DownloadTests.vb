@@ -111,6 +111,9 @@ Public Class DownloadTests
         Assert.Equal(Pixel10 / 2, Double.Parse(world(0), Globalization.CultureInfo.InvariantCulture), 6)
         Assert.Equal(-Pixel10 / 2, Double.Parse(world(3), Globalization.CultureInfo.InvariantCulture), 6)
         Assert.EndsWith("; schon vorhanden", Download(folder, HiDpiSource, "10-10", Point, "011").Single())
+        Dim noWorldFiles As String = NewFolder()
+        Download(noWorldFiles, HiDpiSource, "10-10", Point, "001")
+        Assert.Equal({"10/359/540.jpg"}, Tiles(noWorldFiles, "*.jp*g"))
     End Sub
 
     <Fact>
