@@ -111,21 +111,20 @@ Friend Class Form1
 
         For Ebene = LevelMin To LevelMax
 
-            ' Despite the names, SpaltenMin/SpaltenMax are tile row indices taken from the Y
-            ' bounds and drive the Zeilenzaehler loop, while ZeilenMin/ZeilenMax are column
-            ' indices taken from the X bounds. Rows count from the north edge, so the north bound
+            ' ZeilenMin/ZeilenMax are tile row indices taken from the Y bounds, and SpaltenMin/SpaltenMax
+            ' are column indices taken from the X bounds. Rows count from the north edge, so the north bound
             ' gives the smallest row. Dividing by 256 * Faktor * 2^(19 - Ebene) is the same as
             ' dividing by the tile width Erdumfang / 2^Ebene. Subtracting 1/2 before CInt picks
             ' the tile that contains the bound, except for a value landing exactly on a tile edge.
             ' Example at level 10: the tile width is 39135.76 m. West 1060000 gives (20037508.34 +
             ' 1060000) / 39135.76 = 539.09, so column 539. East 1150000 gives 541.38, so column
             ' 541.
-            SpaltenMax = CInt((Erdumfang / 2 - YMin) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
-            SpaltenMin = CInt((Erdumfang / 2 - YMax) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
-            ZeilenMin = CInt((Erdumfang / 2 + XMin) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
-            ZeilenMax = CInt((Erdumfang / 2 + XMax) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
+            ZeilenMax = CInt((Erdumfang / 2 - YMin) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
+            ZeilenMin = CInt((Erdumfang / 2 - YMax) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
+            SpaltenMin = CInt((Erdumfang / 2 + XMin) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
+            SpaltenMax = CInt((Erdumfang / 2 + XMax) / 256 / Faktor / (2 ^ (19 - Ebene)) - 1 / 2)
 
-            For Zeilenzaehler = SpaltenMin To SpaltenMax
+            For Zeilenzaehler = ZeilenMin To ZeilenMax
 
                 Try
                     ' Anlegen der Verzeichnisse
@@ -134,7 +133,7 @@ Friend Class Form1
                 Catch e As Exception
 
                 End Try
-                For Spaltenzaehler = ZeilenMin To ZeilenMax
+                For Spaltenzaehler = SpaltenMin To SpaltenMax
 
                     Dim URLString As String
                     ' This counts every tile visited in this run, including skipped and missing
