@@ -225,9 +225,9 @@ Friend Class Form1
     '    URLDownloadToCacheFile kopiert den Inhalt einer Datei aus dem Internet in den Cacheverzeichnis des IE.
 
     Protected Sub DownloadOneTile(ByVal UrlString As String, ByVal Ebene As Integer, ByVal Zeilenzaehler As Integer, ByVal Spaltenzaehler As Integer, ByVal Log As Boolean)
-        ' Despite the name, this is metres per pixel at this level, and one tile spans 256 times
-        ' it. At level 10 it is 40075016.69 / 256 / 1024 = 152.87 m.
-        Dim tilesize_in_m As Double = Erdumfang / 256 / (2 ^ Ebene)
+        ' This is metres per pixel at this level, and one tile spans 256 times it. At level 10 it
+        ' is 40075016.69 / 256 / 1024 = 152.87 m.
+        Dim pixelsize_in_m As Double = Erdumfang / 256 / (2 ^ Ebene)
 
         ' Wenn es die Datei noch nicht gibt
         Dim hr As WebRequest
@@ -261,7 +261,7 @@ Friend Class Form1
         ' deleted first, so a file found here is a fresh copy.
         If System.IO.File.Exists(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt) Then
 
-            Labeltext = "Kachel " + Counter.ToString + " (" + Convert.ToInt64((Spaltenzaehler * 256 * tilesize_in_m) - Erdumfang / 2).ToString + "/" + Convert.ToInt64((-Zeilenzaehler * 256 * tilesize_in_m) + Erdumfang / 2).ToString + ") ..." + Microsoft.VisualBasic.Right(UrlString, 40) + " heruntergeladen"
+            Labeltext = "Kachel " + Counter.ToString + " (" + Convert.ToInt64((Spaltenzaehler * 256 * pixelsize_in_m) - Erdumfang / 2).ToString + "/" + Convert.ToInt64((-Zeilenzaehler * 256 * pixelsize_in_m) + Erdumfang / 2).ToString + ") ..." + Microsoft.VisualBasic.Right(UrlString, 40) + " heruntergeladen"
 
             If FileExt = ".jpeg" And CheckSaveJpegAsJpg.Checked Then
                 Rename(Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jpeg", Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + ".jpg")
@@ -282,20 +282,20 @@ Friend Class Form1
                 If HighDpi Then
                     ' ToString follows the current culture and may write a decimal comma, while
                     ' world files need a dot.
-                    PrintLine(1, Replace((tilesize_in_m / 2).ToString, ",", "."))
+                    PrintLine(1, Replace((pixelsize_in_m / 2).ToString, ",", "."))
                     PrintLine(1, "0")
                     PrintLine(1, "0")
-                    PrintLine(1, Replace((-tilesize_in_m / 2).ToString, ",", "."))
+                    PrintLine(1, Replace((-pixelsize_in_m / 2).ToString, ",", "."))
                 Else
-                    PrintLine(1, Replace(tilesize_in_m.ToString, ",", "."))
+                    PrintLine(1, Replace(pixelsize_in_m.ToString, ",", "."))
                     PrintLine(1, "0")
                     PrintLine(1, "0")
-                    PrintLine(1, Replace((-tilesize_in_m).ToString, ",", "."))
+                    PrintLine(1, Replace((-pixelsize_in_m).ToString, ",", "."))
                 End If
                 ' Lines five and six hold x and y of the tile's north-west corner. Example: level
                 ' 10, column 539 gives 539 * 256 * 152.87 - 20037508.34 ≈ 1056665 m.
-                PrintLine(1, Replace(((Spaltenzaehler * 256) * tilesize_in_m - Erdumfang / 2).ToString, ",", "."))
-                PrintLine(1, Replace((-Zeilenzaehler * 256 * tilesize_in_m + Erdumfang / 2).ToString, ",", "."))
+                PrintLine(1, Replace(((Spaltenzaehler * 256) * pixelsize_in_m - Erdumfang / 2).ToString, ",", "."))
+                PrintLine(1, Replace((-Zeilenzaehler * 256 * pixelsize_in_m + Erdumfang / 2).ToString, ",", "."))
                 FileClose(1)
             End If
 
@@ -306,7 +306,7 @@ Friend Class Form1
             If CheckLog.Checked Or Log Then
                 PrintLine(2, (String.Format("{0,10}", (Counter.ToString))) + "; " + Now.ToString + "; " + UrlString + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; nicht gefunden")
             End If
-            Labeltext = "Kachel " + Counter.ToString + " (" + Convert.ToInt64((Spaltenzaehler * 256 * tilesize_in_m) - Erdumfang / 2).ToString + "/" + Convert.ToInt64((-Zeilenzaehler * 256 * tilesize_in_m) + Erdumfang / 2).ToString + ") ..." + Microsoft.VisualBasic.Right(UrlString, 40) + " nicht gefunden"
+            Labeltext = "Kachel " + Counter.ToString + " (" + Convert.ToInt64((Spaltenzaehler * 256 * pixelsize_in_m) - Erdumfang / 2).ToString + "/" + Convert.ToInt64((-Zeilenzaehler * 256 * pixelsize_in_m) + Erdumfang / 2).ToString + ") ..." + Microsoft.VisualBasic.Right(UrlString, 40) + " nicht gefunden"
 
         End If
 
