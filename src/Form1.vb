@@ -12,7 +12,7 @@ Friend Class Form1
     Inherits System.Windows.Forms.Form
 
     ' Flag zur Abbruchsteuerung
-    Dim c2ok As Boolean
+    Dim Abbruch As Boolean
     Dim HighDpi As Boolean = False
     Dim UrlBase As String = ""
     Dim Erdradius As Double
@@ -84,7 +84,7 @@ Friend Class Form1
         ' This must come after AlleControlsSperren, which also disables ButtStop because it is one
         ' of Me.Controls.
         ButtStop.Enabled = True
-        c2ok = False
+        Abbruch = False
 
         Erdradius = 6378137
         ' This is about 40075016.69 m. The tile grid spans x and y from -Erdumfang/2 to
@@ -141,7 +141,7 @@ Friend Class Form1
                     Counter = Counter + 1
                     ' This is checked before every tile, including tiles already on disk. It is
                     ' the only early exit, so the log is closed here as well.
-                    If c2ok Then
+                    If Abbruch Then
                         AlleControlsFreigeben()
                         ButtClose.Visible = True
                         ButtStop.Visible = False
@@ -186,7 +186,7 @@ Friend Class Form1
                     LabelAusgabe.Text = Labeltext
                     LabelAusgabe.Refresh()
                     ' The loop runs on the UI thread. DoEvents is what lets a click on ButtStop
-                    ' run and set c2ok, so without it the run could not be stopped.
+                    ' run and set Abbruch, so without it the run could not be stopped.
                     System.Windows.Forms.Application.DoEvents()
 
                 Next Spaltenzaehler
@@ -203,7 +203,7 @@ Friend Class Form1
         FileClose(2)
     End Sub
     Private Sub ButtStop_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtStop.Click
-        c2ok = True
+        Abbruch = True
     End Sub
 
     ''' <summary>
