@@ -176,7 +176,7 @@ Friend Class Form1
 
                             If CheckLog.Checked Or Log Then
 
-                                PrintLine(2, (String.Format("{0,10}", (Counter.ToString))) + "; " + Now.ToString + "; " + UrlBase + Ebene.ToString + "/" + Zeilenzaehler.ToString + "/" + Spaltenzaehler.ToString + FileExt + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; schon vorhanden")
+                                PrintLine(2, String.Format("{0,10}", Counter) + "; " + Now.ToString + "; " + UrlBase + Ebene.ToString + "/" + Zeilenzaehler.ToString + "/" + Spaltenzaehler.ToString + FileExt + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; schon vorhanden")
 
                             End If
 
@@ -300,11 +300,11 @@ Friend Class Form1
             End If
 
             If CheckLog.Checked Or Log Then
-                PrintLine(2, (String.Format("{0,10}", (Counter.ToString))) + "; " + Now.ToString + "; " + UrlString + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; heruntergeladen")
+                PrintLine(2, String.Format("{0,10}", Counter) + "; " + Now.ToString + "; " + UrlString + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; heruntergeladen")
             End If
         Else
             If CheckLog.Checked Or Log Then
-                PrintLine(2, (String.Format("{0,10}", (Counter.ToString))) + "; " + Now.ToString + "; " + UrlString + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; nicht gefunden")
+                PrintLine(2, String.Format("{0,10}", Counter) + "; " + Now.ToString + "; " + UrlString + "; " + Zielverzeichnis + "\" + Ebene.ToString + "\" + Zeilenzaehler.ToString + "\" + Spaltenzaehler.ToString + FileExt + "; nicht gefunden")
             End If
             Labeltext = "Kachel " + Counter.ToString + " (" + Convert.ToInt64((Spaltenzaehler * 256 * pixelsize_in_m) - Erdumfang / 2).ToString + "/" + Convert.ToInt64((-Zeilenzaehler * 256 * pixelsize_in_m) + Erdumfang / 2).ToString + ") ..." + Microsoft.VisualBasic.Right(UrlString, 40) + " nicht gefunden"
 
@@ -335,10 +335,9 @@ Friend Class Form1
         ' Alle verfügbaren Commandline Parameter abholen
         ' Pfad zum Config FIle
 
-        Dim ConfigFile As Object
         Dim ConfigFileName As String
         ' Command() returns the whole argument string, which is taken as one config file path.
-        ConfigFile = Command()
+        ConfigFileName = Command()
 
         ' Auslesen der Url-Datei und Eintragen in die Combobox
 
@@ -352,15 +351,13 @@ Friend Class Form1
         ' FileExt.
         CbUrl.Text = CbUrl.Items(0)
 
-        If ConfigFile = "" Then
+        If ConfigFileName = "" Then
             Me.Show()
         Else
-            If Trim(ConfigFile) = "/h" Or Trim(ConfigFile) = "/H" Or Trim(ConfigFile) = "/help" Or Trim(ConfigFile) = "/?" Then
+            If Trim(ConfigFileName) = "/h" Or Trim(ConfigFileName) = "/H" Or Trim(ConfigFileName) = "/help" Or Trim(ConfigFileName) = "/?" Then
                 ' Starthilfe geben
                 MsgBox("Anwendung: " + Chr(13) + Chr(10) + "Basemap-Downloader.exe Pfad_zum_Config-File" + Chr(13) + Chr(10) + "z.B.:" + Chr(13) + Chr(10) + "Basemap-Downloader.exe c:\temp\Basemap_HiDPI_Oesterreich.conf")
             Else
-                ConfigFileName = CStr(ConfigFile)
-
                 ' Haben wir ein gültiges Configfile
                 If Not File.Exists(ConfigFileName) Then
                     MsgBox("Das angegebene Config-File" + Chr(13) + Chr(10) + ConfigFileName + Chr(13) + Chr(10) + "wurde nicht gefunden.", MsgBoxStyle.Critical, "Fehler")

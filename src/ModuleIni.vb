@@ -10,8 +10,7 @@ Module ModuleIni
         ' The API fills this buffer in place, so values longer than 254 characters come back cut
         ' short.
         Dim temp As String = Space(255)
-        Dim D As String = ""
-        length = GetPrivateProfileString(sSection, sKey, D, temp, 255, IniFilePathName)
+        length = GetPrivateProfileString(sSection, sKey, "", temp, 255, IniFilePathName)
         ' Zero when the key is missing, because the default passed is empty.
         If length Then
             ' The returned count excludes the terminating null, so Left$ drops it and the leftover
